@@ -136,8 +136,7 @@ Namespace AutomatedTasks
         ''' </summary>
         Public Overridable Function GetNextOccurrenceTimeZone(ByVal currentDate As Date, ByVal lastOcurrence As Date) As ScheduleNextOccurence Implements ISchedule.GetNextOccurrenceTimeZone
 
-            Dim nextOccurrence As New ScheduleNextOccurence
-            nextOccurrence.Date = GetNextOccurrence(currentDate, lastOcurrence)
+            Dim nextOccurrence As ScheduleNextOccurence = GetNextTimeZoneValidDate(GetNextOccurrence(currentDate, lastOcurrence), currentDate)
 
             Return nextOccurrence
 
