@@ -142,7 +142,7 @@ Public Class ScheduleDailyInterval
             Loop
         End If
 
-        result = currentDate
+        result = tmpResult
 
         Return result
     End Function
