@@ -1,8 +1,5 @@
 ' Stand-in for the maker's framework (SOLNEVAN.Framework.BusinessEntities), which no registry serves:
 ' only the members that the library calls. Validators are FluentValidation validators.
-Imports System.ComponentModel
-Imports System.Runtime.Serialization
-Imports FluentValidation
 
 Namespace SOLNEVAN.Framework.BusinessEntities
 
