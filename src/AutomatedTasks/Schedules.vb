@@ -160,9 +160,8 @@ Namespace AutomatedTasks
 
             Do While Not nextOccurrenceFound
 
-                ' AddDays keeps the time of day, so every candidate is tested with the time
-                ' currentDate started with.
-                currentDate = currentDate.AddDays(1)
+                ' Each later day is tested at the scheduled time of day.
+                currentDate = currentDate.Date.AddDays(1).Add(Me.GetTimeSpanOccurrence())
                 ' Reset on each step because the walk can move into or out of February, and the
                 ' clamp has to follow the month.
                 validDay = Me.Day
@@ -426,8 +425,8 @@ Namespace AutomatedTasks
         Private Function GetNextOccurrenceWithSpecificDay(ByVal currentDate As Date, ByVal lastOccurrence As Date) As Date
 
             ' Walks forward one day at a time until a day on or after the threshold date falls on
-            ' SpecificDay and passes the time test. As in the monthly schedule, AddDays keeps the
-            ' starting time of day for every candidate.
+            ' SpecificDay and passes the time test. As in the monthly schedule, each later day is
+            ' tested at the scheduled time of day.
             Dim nextOccurrence As Date = currentDate
             Dim nextOccurrenceFound As Boolean = False
 
@@ -440,7 +439,7 @@ Namespace AutomatedTasks
             End If
 
             Do While Not nextOccurrenceFound
-                currentDate = currentDate.AddDays(1)
+                currentDate = currentDate.Date.AddDays(1).Add(Me.GetTimeSpanOccurrence())
 
                 If Convert.ToInt32(currentDate.ToString("yyyyMMdd")) >= Convert.ToInt32(lastOccurrence.AddDays(Me.Frequency * 7).ToString("yyyyMMdd")) _
                     AndAlso Convert.ToInt32(currentDate.DayOfWeek) = Convert.ToInt32(Me.SpecificDay) _

@@ -11,6 +11,7 @@ Public Class ScheduleWeeklyTests
         Assert.Equal("Occurs every 2 week(s) at 09:05", schedule.GetScheduleDescription())
 
         schedule.SpecificDay = DaysOfWeekEnum.Friday
+        Assert.Equal(New Date(2026, 12, 25, 9, 5, 0), schedule.GetNextOccurrence(New Date(2026, 12, 15, 8, 0, 0), lastRun))
         Assert.Equal(New Date(2026, 12, 25, 9, 5, 0), schedule.GetNextOccurrence(New Date(2026, 12, 15, 10, 0, 0), lastRun))
         Assert.Equal("Occurs every 2 week(s) Friday at 09:05", schedule.GetScheduleDescription())
     End Sub
@@ -60,6 +61,7 @@ Public Class ScheduleMonthlyTests
         Dim schedule As New ScheduleMonthly With {.Day = 15}
         Dim lastRun As New Date(2025, 12, 15, 6, 0, 0)
 
+        Assert.Equal(New Date(2026, 1, 15, 6, 0, 0), schedule.GetNextOccurrence(New Date(2026, 1, 10, 5, 0, 0), lastRun))
         Assert.Equal(New Date(2026, 1, 15, 6, 0, 0), schedule.GetNextOccurrence(New Date(2026, 1, 10, 7, 0, 0), lastRun))
         Assert.True(schedule.IsEventHappenning(New Date(2026, 1, 15, 6, 0, 0), lastRun))
         Assert.False(schedule.IsEventHappenning(New Date(2026, 1, 15, 5, 59, 0), lastRun))
