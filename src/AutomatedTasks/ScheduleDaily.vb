@@ -6,7 +6,7 @@ Namespace AutomatedTasks
 
     ''' <summary>
     ''' Two modes: every Frequency days, or on the weekdays in SpecificDays. When both are set,
-    ''' Frequency wins in IsEventHappenning and GetNextOccurrence.
+    ''' Frequency wins in IsEventHappenning, GetNextOccurrence and GetNextOccurrenceTimeZone.
     ''' </summary>
     <DataContract(Name:="ScheduleDaily")>
     Public Class ScheduleDaily
@@ -132,6 +132,11 @@ Namespace AutomatedTasks
                 Log("No timezones")
                 nextOccurrence.Date = GetNextOccurrence(currentDate, lastOcurrence)
                 Return nextOccurrence
+            End If
+
+            ' Every Frequency days: the zones apply to the plain next run, as in the base class.
+            If Me.Frequency.HasValue Then
+                Return MyBase.GetNextOccurrenceTimeZone(currentDate, lastOcurrence)
             End If
 
             Me.TimeZone.TimeZones = Me.TimeZone.TimeZones.OrderBy(Function(x) x.Offset).ToList
@@ -413,11 +418,13 @@ Namespace AutomatedTasks
         Private Function GetNextOccurrenceWithFrequency(ByVal currentDate As Date, ByVal lastOccurrence As Date) As Date
 
 
-            ' When due, currentDate itself is returned, seconds included. Otherwise the result is
-            ' the last run plus Frequency days at hh:mm. For example, a last run on day D with
-            ' Frequency 3 gives D+3 at 06:00.
+            ' When due, currentDate itself is returned, seconds included. Past the due day but
+            ' before hh:mm, today at hh:mm. Otherwise the result is the last run plus Frequency
+            ' days at hh:mm. For example, a last run on day D with Frequency 3 gives D+3 at 06:00.
             If CInt(currentDate.ToString("yyyyMMdd")) >= CInt(lastOccurrence.AddDays(Me.Frequency.Value).ToString("yyyyMMdd")) AndAlso CInt(Math.Floor(currentDate.TimeOfDay.TotalSeconds)) >= CInt(Math.Floor(Me.GetTimeSpanOccurrence.TotalSeconds)) Then
                 Return currentDate
+            ElseIf CInt(currentDate.ToString("yyyyMMdd")) > CInt(lastOccurrence.AddDays(Me.Frequency.Value).ToString("yyyyMMdd")) Then
+                Return currentDate.Date + Me.GetTimeSpanOccurrence
             Else
                 Return New Date(lastOccurrence.AddDays(Me.Frequency.Value).Year, lastOccurrence.AddDays(Me.Frequency.Value).Month, lastOccurrence.AddDays(Me.Frequency.Value).Day, Me.HourOccurrence, Me.MinuteOccurrence, 0)
             End If
@@ -436,14 +443,13 @@ Namespace AutomatedTasks
             Dim returnLocalDate As Boolean = False
             Dim currentDateAux As Date = currentDate
 
-            ' Today qualifies only if it is a later day than the last run, is listed, and hh:mm
-            ' has been reached. Its time is reset to hh:mm below.
+            ' Today qualifies if it is a later day than the last run and is listed, before or
+            ' after hh:mm. Its time is reset to hh:mm below.
             If currentDateAux.Date > lastOccurrence.Date AndAlso Me.SpecificDays.Contains(CType(currentDateAux.DayOfWeek, DaysOfWeekEnum)) Then
 
-                'validating if current date is a correct day but is before the hh:mm
+                'validating if current date is a correct day, before or after the hh:mm
                 'then save the occurrence as today
-                If Me.SpecificDays.Contains(CType(currentDateAux.DayOfWeek, DaysOfWeekEnum)) AndAlso
-                    CInt(Math.Floor(currentDateAux.TimeOfDay.TotalSeconds)) >= CInt(Math.Floor(Me.GetTimeSpanOccurrence.TotalSeconds)) Then
+                If Me.SpecificDays.Contains(CType(currentDateAux.DayOfWeek, DaysOfWeekEnum)) Then
 
                     nextOcurrenceDate = currentDateAux
                     returnLocalDate = True

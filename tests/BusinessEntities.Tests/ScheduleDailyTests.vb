@@ -26,6 +26,7 @@ Public Class ScheduleDailyTests
 
         Assert.Equal(New Date(2026, 12, 15, 6, 5, 0), schedule.GetNextOccurrence(New Date(2026, 12, 15, 6, 0, 0), lastRun))
         Assert.Equal(New Date(2026, 12, 15, 7, 10, 30), schedule.GetNextOccurrence(New Date(2026, 12, 15, 7, 10, 30), lastRun))
+        Assert.Equal(New Date(2026, 12, 17, 6, 5, 0), schedule.GetNextOccurrence(New Date(2026, 12, 17, 6, 0, 0), lastRun))
     End Sub
 
     <Fact>
@@ -50,11 +51,12 @@ Public Class ScheduleDailyTests
     End Sub
 
     <Fact>
-    Public Sub ListedWeekdays_TodayAfterRunTimeGivesToday_StartFromTodayKeepsTodayBeforeIt()
+    Public Sub ListedWeekdays_TodayGivesTodayBeforeAndAfterRunTime_StartFromTodayKeepsTodayOnTheDayOfTheLastRun()
         Dim schedule As New ScheduleDaily With {.HourOccurrence = 9, .MinuteOccurrence = 30}
         schedule.SpecificDays.AddRange({DaysOfWeekEnum.Monday, DaysOfWeekEnum.Thursday})
 
         Assert.Equal(New Date(2026, 12, 17, 9, 30, 0), schedule.GetNextOccurrence(New Date(2026, 12, 17, 10, 0, 0), New Date(2026, 12, 14, 9, 30, 0)))
+        Assert.Equal(New Date(2026, 12, 17, 9, 30, 0), schedule.GetNextOccurrence(New Date(2026, 12, 17, 8, 0, 0), New Date(2026, 12, 14, 9, 30, 0)))
 
         Dim created As New Date(2026, 12, 17, 8, 0, 0)
         Assert.Equal(New Date(2026, 12, 21, 9, 30, 0), schedule.GetNextOccurrence(created, created))

@@ -27,11 +27,11 @@ Public Class TimeZoneTests
         Dim daily As New ScheduleDaily With {.HourOccurrence = 6}
         daily.SpecificDays.Add(DaysOfWeekEnum.Tuesday)
         Dim nextRun = daily.GetNextOccurrenceTimeZone(New Date(2026, 12, 15, 5, 0, 0), New Date(2026, 12, 8, 6, 0, 0))
-        Assert.Equal(New Date(2026, 12, 22, 6, 0, 0), nextRun.Date)
+        Assert.Equal(New Date(2026, 12, 15, 6, 0, 0), nextRun.Date)
         Assert.False(nextRun.TimeZoneApplied)
 
         daily.TimeZone = Zones()
-        Assert.Equal(New Date(2026, 12, 22, 6, 0, 0), daily.GetNextOccurrenceTimeZone(New Date(2026, 12, 15, 5, 0, 0), New Date(2026, 12, 8, 6, 0, 0)).Date)
+        Assert.Equal(New Date(2026, 12, 15, 6, 0, 0), daily.GetNextOccurrenceTimeZone(New Date(2026, 12, 15, 5, 0, 0), New Date(2026, 12, 8, 6, 0, 0)).Date)
 
         Dim oneTime As New ScheduleOneTime With {.SpecificDate = New Date(2026, 12, 20, 10, 0, 0)}
         Assert.Equal(New Date(2026, 12, 20, 10, 0, 0), oneTime.GetNextOccurrenceTimeZone(New Date(2026, 12, 20, 6, 0, 0), New Date(2026, 12, 1)).Date)
@@ -54,6 +54,15 @@ Public Class TimeZoneTests
         Dim nextRun = oneTime.GetNextOccurrenceTimeZone(New Date(2026, 12, 20, 12, 0, 0), New Date(2026, 12, 1))
         Assert.Equal(Date.MaxValue, nextRun.Date)
         Assert.False(nextRun.TimeZoneApplied)
+    End Sub
+
+    <Fact>
+    Public Sub DailyEveryNDays_AppliesTheZonesToItsNextRun()
+        Dim daily As New ScheduleDaily With {.Frequency = 2, .HourOccurrence = 6, .TimeZone = Zones(3, -2)}
+
+        Dim nextRun = daily.GetNextOccurrenceTimeZone(New Date(2026, 12, 15, 5, 0, 0), New Date(2026, 12, 14, 6, 0, 0))
+        Assert.Equal(New Date(2026, 12, 16, 9, 0, 0), nextRun.Date)
+        Assert.Equal({3L}, nextRun.TimeZones)
     End Sub
 
     <Fact>
