@@ -123,7 +123,7 @@ Public Class ScheduleDailyInterval
 
                 If (tmpResult.TimeOfDay < StartAt) Then
                     tmpResult = tmpResult.Date.Add(StartAt)
-                ElseIf (currentDate.TimeOfDay > EndAt) Then
+                ElseIf (tmpResult.TimeOfDay > EndAt) Then
                     bFound = False
                 End If
             End If

@@ -27,6 +27,7 @@ Public Class ScheduleDailyIntervalTests
         Assert.Equal(New Date(2026, 12, 21, 10, 30, 0), schedule.GetNextOccurrence(New Date(2026, 12, 21, 10, 0, 0), lastRun))
         Assert.Equal(New Date(2026, 12, 21, 8, 0, 0), schedule.GetNextOccurrence(New Date(2026, 12, 21, 7, 0, 0), lastRun))
         Assert.Equal(New Date(2026, 12, 28, 8, 0, 0), schedule.GetNextOccurrence(New Date(2026, 12, 21, 17, 30, 0), lastRun))
+        Assert.Equal(New Date(2026, 12, 28, 8, 0, 0), schedule.GetNextOccurrence(New Date(2026, 12, 21, 16, 50, 0), lastRun))
     End Sub
 
     <Fact>
