@@ -75,7 +75,7 @@ Namespace AutomatedTasks
 
             ' With no last run, the job is due on any day from Day to month end in an allowed
             ' month, at any time of day. After a run, it is due only on Day itself, once the
-            ' scheduled time is reached, and not on a date before the last run's date. Dates are
+            ' scheduled time is reached, and only on a date after the last run's date. Dates are
             ' compared as yyyyMMdd integers, which ignores the time part.
             Dim validMonths As List(Of MonthsEnum)
             Dim validDay As Integer = Me.Day
@@ -110,7 +110,7 @@ Namespace AutomatedTasks
             End If
 
             'If the current date is greather than the lastoccurrence
-            If lastOccurrence.HasValue AndAlso Convert.ToInt32(currentDate.ToString("yyyyMMdd")) >= Convert.ToInt32(lastOccurrence.Value.ToString("yyyyMMdd")) _
+            If lastOccurrence.HasValue AndAlso Convert.ToInt32(currentDate.ToString("yyyyMMdd")) > Convert.ToInt32(lastOccurrence.Value.ToString("yyyyMMdd")) _
                 AndAlso validMonths.Contains(currentDate.Month) AndAlso currentDate.Day = validDay AndAlso CInt(Math.Floor(currentDate.TimeOfDay.TotalSeconds)) >= CInt(Math.Floor(GetTimeSpanOccurrence().TotalSeconds)) Then
                 Return True
             End If
@@ -127,7 +127,7 @@ Namespace AutomatedTasks
         ''' <remarks></remarks>
         Public Overrides Function GetNextOccurrence(ByVal currentDate As Date, ByVal lastOccurrence As Date) As Date
             ' Walks forward one day at a time from currentDate. It stops at a day that is strictly
-            ' after the last run's date, in an allowed month, on or after the clamped day, and
+            ' after the last run's date, in an allowed month, on the clamped day, and
             ' passing the time test. The result is that day at HourOccurrence:MinuteOccurrence
             ' with zero seconds.
             Dim validMonths As List(Of MonthsEnum)
@@ -153,7 +153,7 @@ Namespace AutomatedTasks
             ' and eight digits fit in Int32. Times are compared in whole seconds, so fractions of
             ' a second never decide the test.
             If (Convert.ToInt32(currentDate.ToString("yyyyMMdd")) > Convert.ToInt32(lastOccurrence.ToString("yyyyMMdd")) AndAlso validMonths.Contains(Convert.ToInt32(currentDate.Month)) _
-                  AndAlso currentDate.Day >= validDay AndAlso CInt(Math.Floor(currentDate.TimeOfDay.TotalSeconds)) >= CInt(Math.Floor(Me.GetTimeSpanOccurrence().TotalSeconds))) Then
+                  AndAlso currentDate.Day = validDay AndAlso CInt(Math.Floor(currentDate.TimeOfDay.TotalSeconds)) >= CInt(Math.Floor(Me.GetTimeSpanOccurrence().TotalSeconds))) Then
                 nextOccurrence = currentDate
                 nextOccurrenceFound = True
             End If
@@ -170,7 +170,7 @@ Namespace AutomatedTasks
                 End If
 
                 If (Convert.ToInt32(currentDate.ToString("yyyyMMdd")) > Convert.ToInt32(lastOccurrence.ToString("yyyyMMdd")) AndAlso validMonths.Contains(Convert.ToInt32(currentDate.Month)) _
-                       AndAlso currentDate.Day >= validDay AndAlso CInt(Math.Floor(currentDate.TimeOfDay.TotalSeconds)) >= CInt(Math.Floor(Me.GetTimeSpanOccurrence().TotalSeconds))) Then
+                       AndAlso currentDate.Day = validDay AndAlso CInt(Math.Floor(currentDate.TimeOfDay.TotalSeconds)) >= CInt(Math.Floor(Me.GetTimeSpanOccurrence().TotalSeconds))) Then
                     nextOccurrence = currentDate
                     nextOccurrenceFound = True
                 End If
@@ -401,12 +401,11 @@ Namespace AutomatedTasks
         Private Function GetNextOccurrenceWithFrequency(ByVal currentDate As Date, ByVal lastOccurrence As Date) As Date
 
             ' Returns today at the scheduled time once the threshold date (last run + Frequency ×
-            ' 7 days) is reached and the time of day has passed. Otherwise returns the threshold
+            ' 7 days) is reached, before or after that time of day. Otherwise returns the threshold
             ' date itself at the scheduled time.
             Dim nextOccurrence As Date
 
-            If Convert.ToInt32(currentDate.ToString("yyyyMMdd")) >= Convert.ToInt32(lastOccurrence.AddDays(Me.Frequency * 7).ToString("yyyyMMdd")) _
-                AndAlso CInt(Math.Floor(currentDate.TimeOfDay.TotalSeconds)) >= CInt(Math.Floor(Me.GetTimeSpanOccurrence().TotalSeconds)) Then
+            If Convert.ToInt32(currentDate.ToString("yyyyMMdd")) >= Convert.ToInt32(lastOccurrence.AddDays(Me.Frequency * 7).ToString("yyyyMMdd")) Then
                 nextOccurrence = New Date(currentDate.Year, currentDate.Month, currentDate.Day, Me.HourOccurrence, Me.MinuteOccurrence, 0)
             Else
                 nextOccurrence = New Date(lastOccurrence.AddDays(Me.Frequency * 7).Year, lastOccurrence.AddDays(Me.Frequency * 7).Month, lastOccurrence.AddDays(Me.Frequency * 7).Day, Me.HourOccurrence, Me.MinuteOccurrence, 0)

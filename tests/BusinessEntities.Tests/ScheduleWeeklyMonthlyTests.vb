@@ -17,10 +17,11 @@ Public Class ScheduleWeeklyTests
     End Sub
 
     <Fact>
-    Public Sub NoWeekday_PastThresholdAfterRunTimeGivesTodayAtRunTime()
+    Public Sub NoWeekday_PastThresholdGivesTodayAtRunTime()
         Dim schedule As New ScheduleWeekly With {.HourOccurrence = 9, .MinuteOccurrence = 5}
 
         Assert.Equal(New Date(2026, 12, 21, 9, 5, 0), schedule.GetNextOccurrence(New Date(2026, 12, 21, 11, 0, 0), New Date(2026, 12, 11, 9, 5, 0)))
+        Assert.Equal(New Date(2026, 12, 21, 9, 5, 0), schedule.GetNextOccurrence(New Date(2026, 12, 21, 8, 0, 0), New Date(2026, 12, 11, 9, 5, 0)))
     End Sub
 
     <Fact>
@@ -67,6 +68,11 @@ Public Class ScheduleMonthlyTests
         Assert.False(schedule.IsEventHappenning(New Date(2026, 1, 15, 5, 59, 0), lastRun))
         Assert.False(schedule.IsEventHappenning(New Date(2026, 1, 16, 7, 0, 0), lastRun))
         Assert.Equal("Occurs on the 15th at 06:00", schedule.GetScheduleDescription())
+
+        Dim ranToday As New Date(2026, 1, 15, 6, 0, 0)
+        Assert.False(schedule.IsEventHappenning(New Date(2026, 1, 15, 9, 0, 0), ranToday))
+        Assert.Equal(New Date(2026, 2, 15, 6, 0, 0), schedule.GetNextOccurrence(New Date(2026, 1, 15, 9, 0, 0), ranToday))
+        Assert.Equal(New Date(2026, 2, 15, 6, 0, 0), schedule.GetNextOccurrence(New Date(2026, 1, 16, 9, 0, 0), ranToday))
 
         schedule.SpecificMonths.AddRange({MonthsEnum.March, MonthsEnum.January})
         Assert.Equal("Occurs on the 15th of these month(s): January, March at 06:00", schedule.GetScheduleDescription())
