@@ -53,6 +53,9 @@ Public Class EmailHelper
         Catch ex As Exception
             ' The returned text includes the stack trace as well as the message.
             errMsg = String.Format("Error sending email. Message:{0} StackTrace: {1}", ex.Message, ex.StackTrace)
+        Finally
+            smtpClient?.Dispose()
+            mailMessage?.Dispose()
         End Try
         Return result
     End Function

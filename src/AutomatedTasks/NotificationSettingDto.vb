@@ -5,6 +5,7 @@ Namespace AutomatedTasks
 ''' SMTP settings plus a single recipient. The setting names match the EmailHelper properties one
 ''' for one.
 ''' </summary>
+<DataContract(Name:="NotificationSettingDto")>
 Public Class NotificationSettingDto
 
     Private _SMTPHost As String
