@@ -447,14 +447,8 @@ Namespace AutomatedTasks
             ' after hh:mm. Its time is reset to hh:mm below.
             If currentDateAux.Date > lastOccurrence.Date AndAlso Me.SpecificDays.Contains(CType(currentDateAux.DayOfWeek, DaysOfWeekEnum)) Then
 
-                'validating if current date is a correct day, before or after the hh:mm
-                'then save the occurrence as today
-                If Me.SpecificDays.Contains(CType(currentDateAux.DayOfWeek, DaysOfWeekEnum)) Then
-
-                    nextOcurrenceDate = currentDateAux
-                    returnLocalDate = True
-
-                End If
+                nextOcurrenceDate = currentDateAux
+                returnLocalDate = True
 
             End If
 
