@@ -23,8 +23,7 @@ Public Class ApplicationDto
     <DataMember(Name:="PK_Application", IsRequired:=True)> _
     Public Overridable Property PK_Application() As Long 
         Get
-            ' The field is already Long, so CType leaves the value unchanged.
-            Return CType(Me._pK_Application,Long)
+            Return Me._pK_Application
         End Get
         Set(ByVal value As Long)
         
@@ -116,7 +115,7 @@ Public Class ApplicationVersionDto
     <DataMember(Name:="PK_ApplicationVersion", IsRequired:=True)> _
     Public Overridable Property PK_ApplicationVersion() As Long 
         Get
-            Return CType(Me._pK_ApplicationVersion,Long)
+            Return Me._pK_ApplicationVersion
         End Get
         Set(ByVal value As Long)
         
@@ -231,7 +230,7 @@ Public Class ApplicationVersionFileDto
     <DataMember(Name:="PK_ApplicationVersionFile", IsRequired:=True)> _
     Public Overridable Property PK_ApplicationVersionFile() As Long 
         Get
-            Return CType(Me._pK_ApplicationVersionFile,Long)
+            Return Me._pK_ApplicationVersionFile
         End Get
         Set(ByVal value As Long)
         
@@ -344,7 +343,7 @@ Public Class ApplicationVersionReleaseNoteDto
     <DataMember(Name:="PK_ApplicationVersionReleaseNote", IsRequired:=True)> _
     Public Overridable Property PK_ApplicationVersionReleaseNote() As Long 
         Get
-            Return CType(Me._pK_ApplicationVersionReleaseNote,Long)
+            Return Me._pK_ApplicationVersionReleaseNote
         End Get
         Set(ByVal value As Long)
         
@@ -572,7 +571,7 @@ Public Class AutomatedTaskExecutionLogDto
     <DataMember(Name:="PK_AutomatedTaskExecutionLog", IsRequired:=True)> _
     Public Overridable Property PK_AutomatedTaskExecutionLog() As Long 
         Get
-            Return CType(Me._pK_AutomatedTaskExecutionLog,Long)
+            Return Me._pK_AutomatedTaskExecutionLog
         End Get
         Set(ByVal value As Long)
         
