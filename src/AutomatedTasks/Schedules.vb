@@ -152,7 +152,7 @@ Namespace AutomatedTasks
             ' yyyyMMdd puts year, then month, then day, so integer order matches calendar order,
             ' and eight digits fit in Int32. Times are compared in whole seconds, so fractions of
             ' a second never decide the test.
-            If (Convert.ToInt32(currentDate.ToString("yyyyMMdd")) > Convert.ToInt32(lastOccurrence.ToString("yyyyMMdd")) AndAlso validMonths.Contains(Convert.ToInt32(currentDate.Month)) _
+            If (Convert.ToInt32(currentDate.ToString("yyyyMMdd")) > Convert.ToInt32(lastOccurrence.ToString("yyyyMMdd")) AndAlso validMonths.Contains(currentDate.Month) _
                   AndAlso currentDate.Day = validDay AndAlso CInt(Math.Floor(currentDate.TimeOfDay.TotalSeconds)) >= CInt(Math.Floor(Me.GetTimeSpanOccurrence().TotalSeconds))) Then
                 nextOccurrence = currentDate
                 nextOccurrenceFound = True
@@ -169,7 +169,7 @@ Namespace AutomatedTasks
                     validDay = GetLastDayOfMonth(currentDate)
                 End If
 
-                If (Convert.ToInt32(currentDate.ToString("yyyyMMdd")) > Convert.ToInt32(lastOccurrence.ToString("yyyyMMdd")) AndAlso validMonths.Contains(Convert.ToInt32(currentDate.Month)) _
+                If (Convert.ToInt32(currentDate.ToString("yyyyMMdd")) > Convert.ToInt32(lastOccurrence.ToString("yyyyMMdd")) AndAlso validMonths.Contains(currentDate.Month) _
                        AndAlso currentDate.Day = validDay AndAlso CInt(Math.Floor(currentDate.TimeOfDay.TotalSeconds)) >= CInt(Math.Floor(Me.GetTimeSpanOccurrence().TotalSeconds))) Then
                     nextOccurrence = currentDate
                     nextOccurrenceFound = True
