@@ -94,7 +94,7 @@ Namespace AutomatedTasks
             End If
 
             ' Only February is clamped: Day 29, 30 or 31 becomes 28, or 29 in a leap year.
-            If currentDate.Month = 2 AndAlso Me.Day > GetLastDayOfMonth(currentDate) Then
+            If currentDate.Month = MonthsEnum.February AndAlso Me.Day > GetLastDayOfMonth(currentDate) Then
                 validDay = GetLastDayOfMonth(currentDate)
             End If
 
@@ -144,7 +144,7 @@ Namespace AutomatedTasks
                 validMonths = Me.SpecificMonths
             End If
 
-            If currentDate.Month = 2 AndAlso Me.Day > GetLastDayOfMonth(currentDate) Then
+            If currentDate.Month = MonthsEnum.February AndAlso Me.Day > GetLastDayOfMonth(currentDate) Then
                 validDay = GetLastDayOfMonth(currentDate)
             End If
 
@@ -165,7 +165,7 @@ Namespace AutomatedTasks
                 ' Reset on each step because the walk can move into or out of February, and the
                 ' clamp has to follow the month.
                 validDay = Me.Day
-                If currentDate.Month = 2 AndAlso Me.Day > GetLastDayOfMonth(currentDate) Then
+                If currentDate.Month = MonthsEnum.February AndAlso Me.Day > GetLastDayOfMonth(currentDate) Then
                     validDay = GetLastDayOfMonth(currentDate)
                 End If
 
