@@ -229,18 +229,12 @@ Namespace AutomatedTasks
             ' next month. Month and year both come from AddMonths(1), so December rolls into
             ' January of the following year. A leap-year February gives 29; other Februaries give
             ' 28.
-            Dim CurrentMonth As Integer = currentDate.Month
-            Dim CurrentYear As Integer = currentDate.Year
+            Dim nextMonth As Integer = currentDate.AddMonths(1).Month
+            Dim nextMonthYear As Integer = currentDate.AddMonths(1).Year
 
-            Dim LastDayOfMonth As Integer = 0
+            Dim firstDayOfNextMonth As Date = New Date(nextMonthYear, nextMonth, 1)
 
-            Dim nextmonth As Integer = currentDate.AddMonths(1).Month
-            Dim anotheryear As Integer = currentDate.AddMonths(1).Year
-
-            Dim ultimo As Date = New Date(anotheryear, nextmonth, 1)
-            LastDayOfMonth = ultimo.AddDays(-1).Day
-
-            Return LastDayOfMonth
+            Return firstDayOfNextMonth.AddDays(-1).Day
         End Function
 #End Region
 
