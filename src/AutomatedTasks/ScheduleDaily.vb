@@ -182,10 +182,10 @@ Namespace AutomatedTasks
 
                         ' Zones are sorted by ascending offset. The first conversion at or after
                         ' currentDate is kept, and the rest are skipped.
-                        Dim occureither As Date = TimeZoneConverter.ApplyOffset(nextOccurrenceLocalTime, TimeSpan.FromHours(Me.TimeZone.CurrentOffset), TimeSpan.FromHours(zone.Offset))
+                        Dim zoneOccurrence As Date = TimeZoneConverter.ApplyOffset(nextOccurrenceLocalTime, TimeSpan.FromHours(Me.TimeZone.CurrentOffset), TimeSpan.FromHours(zone.Offset))
 
-                        If occureither >= currentDate Then
-                            timeZoneList.Add(New TimeZoneSchedule With {.Offset = zone.Offset, .CurrentTime = occureither})
+                        If zoneOccurrence >= currentDate Then
+                            timeZoneList.Add(New TimeZoneSchedule With {.Offset = zone.Offset, .CurrentTime = zoneOccurrence})
                             Exit For
                         End If
 
