@@ -281,14 +281,14 @@ Namespace AutomatedTasks
 
                 ' Days are listed in enum order, not in the order they were stored. For example:
                 ' "Occurs on these days: Monday, Friday at 06:00".
-                Dim specificDatesArray As DaysOfWeekEnum() = (From d As DaysOfWeekEnum In Me.SpecificDays Order By d).ToArray
+                Dim orderedDays As DaysOfWeekEnum() = (From d As DaysOfWeekEnum In Me.SpecificDays Order By d).ToArray
                 Dim counter As Integer = 1
 
-                For Each day In specificDatesArray
+                For Each day In orderedDays
                     sb.Append($" {day.ToString()}")
 
                     'add comma except the last register
-                    If counter < specificDatesArray.Count Then
+                    If counter < orderedDays.Count Then
                         sb.Append(",")
                     End If
 
