@@ -100,8 +100,7 @@ Namespace AutomatedTasks
 
         Public Function GetTimeSpanOccurrence() As TimeSpan Implements ISchedule.GetTimeSpanOccurrence
             ' Seconds are always zero. For example, 6 and 30 give 06:30:00.
-            Dim timespanOccurence As New TimeSpan(Me.HourOccurrence, Me.MinuteOccurrence, 0)
-            Return timespanOccurence
+            Return New TimeSpan(Me.HourOccurrence, Me.MinuteOccurrence, 0)
         End Function
 
         ''' <summary>
@@ -136,9 +135,7 @@ Namespace AutomatedTasks
         ''' </summary>
         Public Overridable Function GetNextOccurrenceTimeZone(ByVal currentDate As Date, ByVal lastOcurrence As Date) As ScheduleNextOccurence Implements ISchedule.GetNextOccurrenceTimeZone
 
-            Dim nextOccurrence As ScheduleNextOccurence = GetNextTimeZoneValidDate(GetNextOccurrence(currentDate, lastOcurrence), currentDate)
-
-            Return nextOccurrence
+            Return GetNextTimeZoneValidDate(GetNextOccurrence(currentDate, lastOcurrence), currentDate)
 
         End Function
 
@@ -153,8 +150,7 @@ Namespace AutomatedTasks
         Protected Overridable Function GetTodayOcurrence(ByVal currentDate As DateTime) As DateTime?
             ' The result is not checked against currentDate's time. At 14:10 with a 06:00
             ' schedule, this returns today at 06:00, which is already past.
-            Dim nextRunDate As DateTime? = currentDate.Date + New TimeSpan(Me.HourOccurrence, Me.MinuteOccurrence, 0)
-            Return nextRunDate
+            Return currentDate.Date + New TimeSpan(Me.HourOccurrence, Me.MinuteOccurrence, 0)
         End Function
 
         ''' <summary>
