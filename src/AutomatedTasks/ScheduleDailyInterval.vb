@@ -56,7 +56,6 @@ Public Class ScheduleDailyInterval
     ''' <param name="lastOccurrence">Last time the event ocurred</param>
     ''' <returns></returns>
     Public Overrides Function IsEventHappenning(ByVal currentDate As Date, ByVal lastOccurrence As Date?) As Boolean
-        Dim minutesInterval As Integer = Me.Interval
         ' An interval of zero or less throws before the dates are checked.
         If (Me.Interval <= 0) Then
             Throw New Exception("No interval especified")
@@ -67,7 +66,7 @@ Public Class ScheduleDailyInterval
             Return True
         Else
             'we are using minutes because this is the smallest supported time value from the UI
-            If currentDate >= lastOccurrence.Value.AddMinutes(minutesInterval) Then
+            If currentDate >= lastOccurrence.Value.AddMinutes(Me.Interval) Then
                 Return True
             Else
                 Return False
@@ -112,7 +111,6 @@ Public Class ScheduleDailyInterval
             Throw New Exception("No specific days were specified")
         End If
 
-        Dim result As Date = currentDate
         Dim bFound As Boolean = False
 
         Dim tmpResult As Date = currentDate
@@ -142,9 +140,7 @@ Public Class ScheduleDailyInterval
             Loop
         End If
 
-        result = tmpResult
-
-        Return result
+        Return tmpResult
     End Function
     ''' <summary>
     ''' Get next occurrence with it's time zone
