@@ -354,18 +354,13 @@ Namespace AutomatedTasks
 
             ' Chooses the path by SpecificDay. Both paths return a date at
             ' HourOccurrence:MinuteOccurrence with zero seconds.
-            Dim nextOccurrence As Date = currentDate
-
-
             If Me.SpecificDay = DaysOfWeekEnum.None Then
-                nextOccurrence = GetNextOccurrenceWithFrequency(currentDate, lastOccurrence)
+                Return GetNextOccurrenceWithFrequency(currentDate, lastOccurrence)
 
             Else
-                nextOccurrence = GetNextOccurrenceWithSpecificDay(currentDate, lastOccurrence)
+                Return GetNextOccurrenceWithSpecificDay(currentDate, lastOccurrence)
 
             End If
-
-            Return nextOccurrence
         End Function
 
         ''' <summary>
