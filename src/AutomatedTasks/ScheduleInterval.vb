@@ -122,16 +122,11 @@ Namespace AutomatedTasks
         ''' </summary>
         Public Overrides Function GetScheduleDescription() As String
 
-            Dim sb As New System.Text.StringBuilder
-
-            Dim enumType As Type = GetType(IntervalTypeEnum)
             ' Enum.GetName returns Nothing for an undefined value, which leaves the unit blank in
             ' the text.
-            Dim typeName As String = [Enum].GetName(enumType, _IntervalType)
+            Dim typeName As String = [Enum].GetName(GetType(IntervalTypeEnum), _IntervalType)
 
-            sb.Append($"Occurs every {Interval} {typeName}")
-
-            Return sb.ToString
+            Return $"Occurs every {Interval} {typeName}"
 
         End Function
 
